@@ -1,0 +1,4 @@
+Partial Class Hlavni
+    Inherits System.Windows.Forms.Form
+
+End Class
