@@ -241,7 +241,7 @@ Partial Public Class Hlavni
     ''' error and returns 0, the default for Integer. Lengths above Integer.MaxValue (about 2.1 GB)
     ''' make CInt throw, and that also ends in 0.
     ''' </summary>
-    Private Function CheckSizeOnWeb(linkAdress As String) As Integer
+    Friend Function CheckSizeOnWeb(linkAdress As String) As Integer
         Try
             Dim request As WebRequest = WebRequest.Create(linkAdress)
             ' With a proxy, the proxy gets the stored name and password. Without one, the current
@@ -267,10 +267,317 @@ Partial Public Class Hlavni
     End Function
 
 
-    ''' <summary>
-    ''' Steps used in this form are 1 welcome, 2 install method, 3 check, and 4 download.
-    ''' </summary>
     Private Sub backDownload_Click(sender As Object, e As EventArgs) Handles backDownload.Click
         DesignProgressStep(3)
+    End Sub
+    Private Sub Hlavni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' The step list (225) beside the content (529); the designer lays the step panels out side by side.
+        Me.ClientSize = New System.Drawing.Size(754, 524)
+        objWriter = New StreamWriter(New FileStream(Path.Combine(Path.GetTempPath(), "InstallEviZak.log"), FileMode.Append, FileAccess.Write, FileShare.ReadWrite))
+        objWriter.AutoFlush = True
+        DetailLog("Spuštění instalace", Now)
+        WindowsVersion = My.Computer.Info.OSFullName
+        ServicePack = Environment.OSVersion.ServicePack
+        Architektura = If(Environment.Is64BitOperatingSystem, 64, 32)
+        DetailLog("Operační systém", WindowsVersion & " " & ServicePack & " (" & Architektura & " bit)")
+        ZjistiKomponenty()
+        Dim nastaveni = System.Configuration.ConfigurationManager.AppSettings
+        LinkPDF = nastaveni("LinkPDF")
+        LinkInternetExplorer = nastaveni("LinkInternetExplorer")
+        LinkMSSQL86 = nastaveni("LinkMSSQL86")
+        LinkMSSQL64 = nastaveni("LinkMSSQL64")
+        LinkProgram_Full = nastaveni("LinkProgram_Full")
+        LinkProgram_Omez = nastaveni("LinkProgram_Omez")
+        JmenoProgramu = nastaveni("JmenoProgramu")
+        NastavJazyk("CZ")
+        DesignProgressStep(1)
+    End Sub
+
+    ''' <summary>
+    ''' Looks for each component where its setup registers it, at the start and again in the final control.
+    ''' </summary>
+    Private Sub ZjistiKomponenty()
+        MamePDF = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Adobe\Acrobat Reader") IsNot Nothing
+        MameIE = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Internet Explorer") IsNot Nothing
+        MameSQL = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Microsoft SQL Server") IsNot Nothing
+        DetailLog("Adobe PDF Reader nainstalován", MamePDF)
+        DetailLog("Internet Explorer nainstalován", MameIE)
+        DetailLog("Microsoft SQL Server nainstalován", MameSQL)
+    End Sub
+
+    Public Sub DetailLog(text As String, hodnota As Object)
+        DetailLogOnlyText(text & ": " & Convert.ToString(hodnota))
+    End Sub
+
+    Public Sub DetailLogOnlyText(text As String)
+        objWriter.WriteLine(Now.ToString("yyyy-MM-dd HH:mm:ss") & "  " & text)
+    End Sub
+
+    ''' <summary>
+    ''' Steps: 1 welcome, 2 install method, 3 check, 4 download, 5 install, 6 final control.
+    ''' </summary>
+    Private Sub DesignProgressStep(krok As Integer)
+        Dim panely() As Panel = {panelWelcome, panelMethod, panelCheck, panelDownload, panelInstall, panelFControl}
+        Dim menu() As Panel = {pnlWelcome, pnlZpusob, pnlReq, pnlDownload, pnlInstall, pnlFinalControl}
+        Dim nazvy() As String = {Vitejte, Zpusob, Potrebne, Downloading, Install, FControl}
+        For i = 0 To 5
+            panely(i).Location = New System.Drawing.Point(225, 112)
+            panely(i).Visible = (i = krok - 1)
+            menu(i).BackColor = If(i = krok - 1, Color.SteelBlue, SystemColors.ControlDarkDark)
+        Next
+        CisloProgresiku = krok
+        lblMenuProgress.Text = nazvy(krok - 1)
+    End Sub
+
+    Private Function T(cesky As String, anglicky As String) As String
+        Return If(PouzivanyJazyk = "EN", anglicky, cesky)
+    End Function
+
+    ''' <summary>
+    ''' Sets every text of the wizard and its messages in the language "CZ" or "EN".
+    ''' </summary>
+    Private Sub NastavJazyk(jazyk As String)
+        PouzivanyJazyk = jazyk
+        DetailLog("Jazyk", jazyk)
+        Vitejte = T("VÍTEJTE", "WELCOME")
+        Zpusob = T("ZPŮSOB INSTALACE", "INSTALL METHOD")
+        Potrebne = T("POŽADAVKY", "REQUIREMENT")
+        Downloading = T("STAHOVÁNÍ", "DOWNLOADING")
+        Install = T("INSTALACE", "INSTALLING")
+        FControl = T("KONTROLA", "FINAL CONTROL")
+        Finish = T("DOKONČENÍ", "FINISH")
+        Dalsi = T("DALŠÍ", "NEXT")
+        Predchozi = T("ZPĚT", "BACK")
+        Stazeno = T("Staženo", "Downloaded")
+        ChybaPriStahovani = T("Při stahování došlo k chybě. Zkontrolujte připojení a zkuste to znovu.", "An error occurred while downloading. Check the connection and try again.")
+        Instaluji = T("Instaluji...", "Installing...")
+        CekamInstall = T("Čekám na instalaci", "Waiting for install")
+        DokoncenInstall = T("Instalace dokončena", "Install finished")
+        NoConnect = T("Nepodařilo se připojit k serveru. Zkontrolujte připojení nebo nastavení proxy serveru.", "Could not connect to the server. Check the connection or the proxy settings.")
+        UkoncitText = T("Opravdu chcete ukončit instalaci?", "Do you really want to quit the installation?")
+        ChybovaHlaska_ServicePack2 = T("Kompletní instalace vyžaduje Service Pack 2. Nainstalujte jej, nebo zvolte omezenou instalaci.", "The full install needs Service Pack 2. Install it, or choose the limited install.")
+        ChybovaHlaska_ServicePack3 = T("Kompletní instalace vyžaduje Service Pack 3. Nainstalujte jej, nebo zvolte omezenou instalaci.", "The full install needs Service Pack 3. Install it, or choose the limited install.")
+        lblVitejte.Text = Vitejte
+        lblZpusobInstalace.Text = Zpusob
+        lblPotrebne.Text = Potrebne
+        lblStahovani.Text = Downloading
+        lblInstalace.Text = Install
+        lblFinalControl.Text = FControl
+        lblFinish.Text = Finish
+        WelcomeMessageEN.Visible = (jazyk = "EN")
+        WelcomeMessageCZ.Visible = Not WelcomeMessageEN.Visible
+        For Each tlacitko In {nextWelcome, nextMethod, nextCheck}
+            tlacitko.Text = Dalsi
+        Next
+        For Each tlacitko In {backMethod, backCheck, backDownload}
+            tlacitko.Text = Predchozi
+        Next
+        grpMethod.Text = Zpusob
+        radFull.Text = T("KOMPLETNÍ INSTALACE", "FULL INSTALL")
+        lblMethod1_1.Text = T("Včetně datových souborů.", "With the data files.")
+        lblMethod1_2.Text = T("Použití: Na lokálním počítači nebo serveru.", "Use: on a local computer or a server.")
+        radOmez.Text = T("OMEZENÁ INSTALACE", "LIMITED INSTALL")
+        lblMethod2_1.Text = T("Bez datových souborů.", "Without the data files.")
+        lblMethod2_2.Text = T("Použití: Na stanici sítě.", "Use: on a network workstation.")
+        chkProxy.Text = T("Pro stahování použít proxy server", "Use a proxy server for downloading")
+        lblCesta.Text = T("Cesta:", "Path:")
+        grpCheck.Text = T("KONTROLA SOUČÁSTÍ", "CHECK COMPONENTS")
+        lblControlPDF.Text = T("Kontrola Adobe PDF Reader", "Check Adobe PDF Reader")
+        lblControlIE.Text = T("Kontrola Internet Explorer", "Check Internet Explorer")
+        lblControlSQL.Text = T("Kontrola Microsoft SQL Server", "Check Microsoft SQL Server")
+        grpDownload.Text = Downloading
+        For Each popisek In {lblSpeedPDF, lblSpeedIE, lblSpeedSQL, lblSpeedProgram}
+            popisek.Text = T("Rychlost:", "Speed:")
+        Next
+        For Each popisek In {lblSizeTextPDF, lblSizeTextIE, lblSizeTextSQL, lblSizeTextProgram}
+            popisek.Text = T("Velikost:", "Size:")
+        Next
+        For Each popisek In {lblStazenoPDF, lblStazenoIE, lblStazenoSQL, lblStazenoProgram}
+            popisek.Text = Stazeno
+        Next
+        nextDownload.Text = T("KLIKNUTÍM STÁHNETE A NAINSTALUJETE SOFTWARE", "CLICK TO DOWNLOAD AND INSTALL THE SOFTWARE")
+        grpInstall.Text = Install
+        grpFControl.Text = FControl
+        lblCheckPDF.Text = lblControlPDF.Text
+        lblCheckIE.Text = lblControlIE.Text
+        lblCheckSQL.Text = lblControlSQL.Text
+        lblCheckProgram.Text = T("Kontrola ", "Check ") & lblDownProgram.Text
+        lblError.Text = T("Varování: některé součásti nejsou nainstalovány. Spusťte instalaci znovu.", "Warning: some components are not installed. Run the installation again.")
+        chkFOtevrit.Text = T("Otevřít složku s programem", "Open the program folder")
+        chkFPortex.Text = T("Spustit ", "Start ") & lblDownProgram.Text
+        buttonFinish.Text = T("Dokončit", "Finish")
+        testconnect.Text = T("Test připojení", "Connection test")
+        testconnect.lblServer.Text = T("Proxy server:", "Proxy server:")
+        testconnect.lblJmeno.Text = T("Jméno:", "Name:")
+        testconnect.lblHeslo.Text = T("Heslo:", "Password:")
+        testconnect.btnTest.Text = T("Znovu otestovat", "Test again")
+        testconnect.btnZrusit.Text = T("Zrušit", "Cancel")
+        If CisloProgresiku > 0 Then
+            DesignProgressStep(CisloProgresiku)
+        End If
+    End Sub
+
+    Private Sub NastavEN_Click(sender As Object, e As EventArgs) Handles NastavEN.Click
+        NastavJazyk("EN")
+    End Sub
+
+    Private Sub NastavCZ_Click(sender As Object, e As EventArgs) Handles NastavCZ.Click
+        NastavJazyk("CZ")
+    End Sub
+
+    Private Sub Panel1_MouseDown(sender As Object, e As MouseEventArgs) Handles Panel1.MouseDown
+        X = Control.MousePosition.X - Me.Left
+        Y = Control.MousePosition.Y - Me.Top
+    End Sub
+
+    Private Sub Panel1_MouseMove(sender As Object, e As MouseEventArgs) Handles Panel1.MouseMove
+        If e.Button = MouseButtons.Left Then
+            Point = Control.MousePosition
+            Point.Offset(-X, -Y)
+            Me.Location = Point
+        End If
+    End Sub
+
+    Private Sub minimize_Click(sender As Object, e As EventArgs) Handles minimize.Click
+        Me.WindowState = FormWindowState.Minimized
+    End Sub
+
+    Private Sub vypnout_Click(sender As Object, e As EventArgs) Handles vypnout.Click
+        If MsgBox(UkoncitText, MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            DetailLogOnlyText("Instalace ukončena uživatelem")
+            Me.Close()
+        End If
+    End Sub
+
+    Private Sub radFull_CheckedChanged(sender As Object, e As EventArgs) Handles radFull.CheckedChanged, radOmez.CheckedChanged
+        FullInstall = radFull.Checked
+    End Sub
+
+    Private Sub chkProxy_CheckedChanged(sender As Object, e As EventArgs) Handles chkProxy.CheckedChanged
+        MameProxy = chkProxy.Checked
+    End Sub
+
+    Private Sub btnPatch_Click(sender As Object, e As EventArgs) Handles btnPatch.Click
+        If PathDialog.ShowDialog() = DialogResult.OK Then
+            txtPatch.Text = PathDialog.SelectedPath
+        End If
+    End Sub
+    Private Sub nextDownload_Click(sender As Object, e As EventArgs) Handles nextDownload.Click
+        ' Components that step 3 found missing (SQL Server only for the full install), then the program.
+        Dim linky() As String = {If(MamePDF, Nothing, LinkPDF), If(MameIE, Nothing, LinkInternetExplorer), If(FullInstall And Not MameSQL, AktivniLinkMSSQL, Nothing), If(FullInstall, LinkProgram_Full, LinkProgram_Omez)}
+        Dim pruhy() As ProgressBar = {prgDownPDF, prgDownIE, prgDownSQL, prgDownProgram}
+        Dim rychlosti() As Label = {speedPDF, speedIE, speedSQL, speedProgram}
+        Dim popisky() As Label = {lblSpeedPDF, lblSpeedIE, lblSpeedSQL, lblSpeedProgram}
+        Dim stazeno() As Label = {lblStazenoPDF, lblStazenoIE, lblStazenoSQL, lblStazenoProgram}
+        Dim soubory(3) As String
+        For i = 0 To 3
+            If linky(i) IsNot Nothing Then
+                soubory(i) = Stahni(linky(i), pruhy(i), rychlosti(i))
+                If soubory(i) Is Nothing Then
+                    MsgBox(ChybaPriStahovani, MsgBoxStyle.Critical)
+                    Exit Sub
+                End If
+                popisky(i).Visible = False
+                rychlosti(i).Visible = False
+                stazeno(i).Visible = True
+            End If
+        Next
+        DesignProgressStep(5)
+        Dim radky() As Panel = {pInstPDF, pInstIE, pInstSQL, pInstProgram}
+        Dim radky2() As Panel = {pInstPDF2, pInstIE2, pInstSQL2, pInstProgram2}
+        Dim stavy() As Label = {lblInstallPDF, lblInstallIE, lblInstallSQL, lblInstallProgram}
+        Dim parametry() As String = {"/sAll /rs", "/passive /norestart", "/QS /ACTION=Install /FEATURES=SQL /INSTANCENAME=SQLEXPRESS /IACCEPTSQLSERVERLICENSETERMS"}
+        For i = 0 To 3
+            radky(i).Visible = soubory(i) IsNot Nothing
+            radky2(i).Visible = radky(i).Visible
+            stavy(i).Text = CekamInstall
+        Next
+        For i = 0 To 3
+            If soubory(i) IsNot Nothing Then
+                stavy(i).Text = Instaluji
+                If i = 3 Then
+                    System.IO.Compression.ZipFile.ExtractToDirectory(soubory(i), CestaKInstalaci)
+                Else
+                    Dim setup = Process.Start(soubory(i), parametry(i))
+                    Do Until setup.HasExited
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
+                End If
+                DetailLog("Nainstalováno", soubory(i))
+                stavy(i).Text = DokoncenInstall
+            End If
+        Next
+        DesignProgressStep(6)
+        ZjistiKomponenty()
+        MameProgram = File.Exists(Path.Combine(CestaKInstalaci, JmenoProgramu))
+        DetailLog("Program nainstalován", MameProgram)
+        imgPDFok.Visible = MamePDF
+        imgPDFcancel.Visible = Not MamePDF
+        imgIEok.Visible = MameIE
+        imgIEcancel.Visible = Not MameIE
+        imgSQLok.Visible = MameSQL
+        imgSQLcancel.Visible = Not MameSQL
+        imgProgramOK.Visible = MameProgram
+        imgProgramCancel.Visible = Not MameProgram
+        ' The SQL Server row is checked only for the full install.
+        grpFControl.Size = New System.Drawing.Size(510, If(FullInstall, 172, 135))
+        lblError.Visible = Not (MamePDF And MameIE And MameProgram And (MameSQL Or Not FullInstall))
+    End Sub
+
+    ''' <summary>
+    ''' Downloads the link into the temp folder with progress and speed; returns the file, or Nothing on an error.
+    ''' </summary>
+    Private Function Stahni(link As String, pruh As ProgressBar, rychlost As Label) As String
+        Dim soubor = Path.Combine(Path.GetTempPath(), Path.GetFileName(New Uri(link).LocalPath))
+        Try
+            WReq = WebRequest.Create(link)
+            If MameProxy = True Then
+                WReq.Proxy = New WebProxy(ProxyServer)
+                WReq.Proxy.Credentials = New NetworkCredential(ProxyJmeno, ProxyPass)
+            End If
+            WRes = WReq.GetResponse
+            Delka = WRes.ContentLength
+            pruh.Maximum = CInt(Delka)
+            buffe = New Byte(65535) {}
+            pozice = 0
+            last = 0
+            lastUpdate = Now
+            StreamFile = New FileStream(soubor, FileMode.Create)
+            Using odpoved = WRes.GetResponseStream()
+                Do
+                    Dim precteno = odpoved.Read(buffe, 0, buffe.Length)
+                    If precteno = 0 Then Exit Do
+                    StreamFile.Write(buffe, 0, precteno)
+                    pozice += precteno
+                    pruh.Value = CInt(pozice)
+                    If (Now - lastUpdate).TotalSeconds >= 0.5 Then
+                        rychlost.Text = Math.Round((pozice - last) / 1024 / (Now - lastUpdate).TotalSeconds) & " kb/s"
+                        last = pozice
+                        lastUpdate = Now
+                    End If
+                    Application.DoEvents()
+                Loop
+            End Using
+            StreamFile.Close()
+            WRes.Close()
+            DetailLog("Staženo", link & " -> " & soubor)
+            Return soubor
+        Catch ex As Exception
+            If StreamFile IsNot Nothing Then StreamFile.Close()
+            DetailLog("Chyba při stahování '" & link & "'", ex.Message)
+            Return Nothing
+        End Try
+    End Function
+
+    Private Sub buttonFinish_Click(sender As Object, e As EventArgs) Handles buttonFinish.Click
+        If chkFOtevrit.Checked Then
+            Process.Start(CestaKInstalaci)
+        End If
+        If chkFPortex.Checked Then
+            Process.Start(Path.Combine(CestaKInstalaci, JmenoProgramu))
+        End If
+        DetailLogOnlyText("Instalace dokončena")
+        Me.Close()
     End Sub
 End Class
