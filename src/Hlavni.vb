@@ -572,7 +572,11 @@ Partial Public Class Hlavni
 
     Private Sub buttonFinish_Click(sender As Object, e As EventArgs) Handles buttonFinish.Click
         If chkFOtevrit.Checked Then
-            Process.Start(CestaKInstalaci)
+            Try
+                Process.Start(CestaKInstalaci)
+            Catch ex As Exception
+                DetailLog("Nepodařilo se otevřít složku s programem", ex.Message)
+            End Try
         End If
         If chkFPortex.Checked Then
             Process.Start(Path.Combine(CestaKInstalaci, JmenoProgramu))
