@@ -3,6 +3,8 @@
 # and opens the wizard on the user's display. The server stops when the wizard closes.
 set -e
 cd "$(dirname "$0")"
+# The designer's font with its metrics, so that the form keeps its layout (fonts.conf).
+export FONTCONFIG_FILE="$PWD/fonts.conf"
 dotnet build stubs/StandIn/StandIn.vbproj -nologo -v q
 dotnet build src/InstallEviZak.vbproj -nologo -v q
 bash stubs/serve >/dev/null 2>&1 &

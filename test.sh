@@ -3,6 +3,8 @@
 # the tests on a virtual display with a window manager. Ends with "N passed, N failed".
 set -eo pipefail
 cd "$(dirname "$0")"
+# The designer's font with its metrics, so that the form keeps its layout (fonts.conf).
+export FONTCONFIG_FILE="$PWD/fonts.conf"
 dotnet build stubs/StandIn/StandIn.vbproj -nologo -v q
 dotnet build tests/InstallEviZak.Tests.vbproj -nologo -v q
 port=$(grep -o 'LinkProgram_Full" value="http://127.0.0.1:[0-9]*' src/App.config | grep -o '[0-9]*$')

@@ -1762,7 +1762,7 @@ Partial Class Hlavni
         'Hlavni
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1796, 918)
         Me.Controls.Add(Me.panelLeft)
         Me.Controls.Add(Me.panelInstall)

@@ -5,6 +5,7 @@ Public Class StartTests
         Dim f = Spust(1)
         Try
             Assert.Equal(New Size(754, 524), f.ClientSize)
+            Assert.Equal(225, f.panelLeft.Width)
             Assert.Equal(FormBorderStyle.None, f.FormBorderStyle)
             Assert.True(f.panelWelcome.Visible)
             Assert.Equal(New Point(225, 112), f.panelWelcome.Location)
