@@ -17,7 +17,7 @@ packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //'
 runner="$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 out=$(mktemp)
 status=0
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" bash -c \
+MONO_IOMAP=all timeout 900 xvfb-run -a -s "-screen 0 1280x1024x24" bash -c \
   "openbox >/dev/null 2>&1 & sleep 1; mono '$runner' tests/bin/Debug/net48/InstallEviZak.Tests.dll" | tee "$out" || status=$?
 summary=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$out" | tail -1)
 read -r total errors failed skipped <<< "$(echo "$summary" | grep -o '[0-9]*' | tr '\n' ' ')"

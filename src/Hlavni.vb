@@ -270,6 +270,7 @@ Partial Public Class Hlavni
     Private Sub backDownload_Click(sender As Object, e As EventArgs) Handles backDownload.Click
         DesignProgressStep(3)
     End Sub
+
     Private Sub Hlavni_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The step list (225) beside the content (529); the designer lays the step panels out side by side.
         Me.ClientSize = New System.Drawing.Size(754, 524)
