@@ -16,9 +16,8 @@ Partial Public Class Hlavni
             ElseIf InStr(WindowsVersion, "Windows 7") Then
                 DetailLog("Použitá architektura pro MSSQL Server", Architektura)
             ElseIf InStr(WindowsVersion, "Windows Vista") Then
-                ' Only the exact text "Service Pack 1" blocks the install. Any other value passes,
-                ' including an empty one.
-                If ServicePack = "Service Pack 1" And MameSQL = False Then
+                ' Anything but "Service Pack 2" blocks the install, an empty value (no service pack) too.
+                If ServicePack <> "Service Pack 2" And MameSQL = False Then
                     DetailLog("Chyba u operačního systému", ChybovaHlaska_ServicePack2)
                     MsgBox(ChybovaHlaska_ServicePack2)
                     ' Stays on step 2 so the user can switch to the limited install.
@@ -42,7 +41,7 @@ Partial Public Class Hlavni
             ElseIf InStr(WindowsVersion, "Windows Server 2008 R2") Then
                 DetailLog("Použitá architektura pro MSSQL Server", Architektura)
             ElseIf InStr(WindowsVersion, "Windows Server 2008") Then
-                If ServicePack = "Service Pack 1" And MameSQL = False Then
+                If ServicePack <> "Service Pack 2" And MameSQL = False Then
                     DetailLog("Chyba u operačního systému", ChybovaHlaska_ServicePack2)
                     MsgBox(ChybovaHlaska_ServicePack2)
                     DesignProgressStep(2)
@@ -53,7 +52,7 @@ Partial Public Class Hlavni
             ElseIf InStr(WindowsVersion, "Windows Server 2012") Then
                 DetailLog("Použitá architektura pro MSSQL Server", Architektura)
             ElseIf InStr(WindowsVersion, "Windows Server 2003") Then
-                If ServicePack = "Service Pack 1" And MameSQL = False Then
+                If ServicePack <> "Service Pack 2" And MameSQL = False Then
                     DetailLog("Chyba u operačního systému", ChybovaHlaska_ServicePack2)
                     MsgBox(ChybovaHlaska_ServicePack2)
                     DesignProgressStep(2)

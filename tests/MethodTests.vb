@@ -40,7 +40,7 @@ Public Class MethodTests
         Dim f = Spust()
         Try
             For Each pripad In {({"Microsoft Windows XP Professional", "Service Pack 2"}, f.ChybovaHlaska_ServicePack3),
-                                ({"Microsoft Windows Vista Business", "Service Pack 1"}, f.ChybovaHlaska_ServicePack2),
+                                ({"Microsoft Windows Vista Business", ""}, f.ChybovaHlaska_ServicePack2),
                                 ({"Microsoft Windows Server 2008 Standard", "Service Pack 1"}, f.ChybovaHlaska_ServicePack2),
                                 ({"Microsoft Windows Server 2003 Standard", "Service Pack 1"}, f.ChybovaHlaska_ServicePack2)}
                 f.WindowsVersion = pripad.Item1(0)
