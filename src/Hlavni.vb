@@ -169,7 +169,7 @@ Partial Public Class Hlavni
             lblSizePDF.Visible = True
             ' Bytes are divided by 1,000,000 (decimal MB). For example, 52,428,800 bytes shows
             ' "52.43 MB". A failed size check returns 0 and shows "0 MB".
-            lblSizePDF.Text = Math.Round(Convert.ToDouble(CheckSizeOnWeb(LinkPDF) / 1000000), 2) & " MB"
+            lblSizePDF.Text = Math.Round(CheckSizeOnWeb(LinkPDF) / 1000000, 2) & " MB"
         End If
         If MameIE = True Then
             lblDownIE.ForeColor = Color.YellowGreen
@@ -192,7 +192,7 @@ Partial Public Class Hlavni
             lblStazenoIE.Visible = False
             lblSizeTextIE.Visible = True
             lblSizeIE.Visible = True
-            lblSizeIE.Text = Math.Round(Convert.ToDouble(CheckSizeOnWeb(LinkInternetExplorer) / 1000000), 2) & " MB"
+            lblSizeIE.Text = Math.Round(CheckSizeOnWeb(LinkInternetExplorer) / 1000000, 2) & " MB"
         End If
         If MameSQL = True Then
             lblDownSQL.ForeColor = Color.YellowGreen
@@ -215,7 +215,7 @@ Partial Public Class Hlavni
             lblStazenoSQL.Visible = False
             lblSizeTextSQL.Visible = True
             lblSizeSQL.Visible = True
-            lblSizeSQL.Text = Math.Round(Convert.ToDouble(CheckSizeOnWeb(AktivniLinkMSSQL) / 1000000), 2) & " MB"
+            lblSizeSQL.Text = Math.Round(CheckSizeOnWeb(AktivniLinkMSSQL) / 1000000, 2) & " MB"
         End If
 
         ' The application itself is always downloaded, so its row always starts as pending.
@@ -229,9 +229,9 @@ Partial Public Class Hlavni
         lblSizeTextProgram.Visible = True
         lblSizeProgram.Visible = True
         If FullInstall = True Then
-            lblSizeProgram.Text = Math.Round(Convert.ToDouble(CheckSizeOnWeb(LinkProgram_Full) / 1000000), 2) & " MB"
+            lblSizeProgram.Text = Math.Round(CheckSizeOnWeb(LinkProgram_Full) / 1000000, 2) & " MB"
         Else
-            lblSizeProgram.Text = Math.Round(Convert.ToDouble(CheckSizeOnWeb(LinkProgram_Omez) / 1000000), 2) & " MB"
+            lblSizeProgram.Text = Math.Round(CheckSizeOnWeb(LinkProgram_Omez) / 1000000, 2) & " MB"
         End If
         DesignProgressStep(4)
     End Sub
