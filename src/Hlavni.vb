@@ -246,17 +246,15 @@ Partial Public Class Hlavni
             ' With a proxy, the proxy gets the stored name and password. Without one, the current
             ' Windows user's credentials are sent to the target server.
             If MameProxy = True Then
-                Dim myProxy As New System.Net.WebProxy(ProxyServer)
-                request.Proxy = myProxy
-                Dim myCredentials As New System.Net.NetworkCredential(ProxyJmeno, ProxyPass)
-                request.Proxy.Credentials = myCredentials
+                request.Proxy = New WebProxy(ProxyServer)
+                request.Proxy.Credentials = New NetworkCredential(ProxyJmeno, ProxyPass)
             Else
                 request.Credentials = CredentialCache.DefaultCredentials
             End If
             ' The cast to HttpWebResponse holds only for http or https links. Other schemes throw
             ' and end in the catch.
             Dim Response As HttpWebResponse = request.GetResponse
-            ' Delka is a shared field and keeps only the length from the most recent call.
+            ' Delka is a field of the form and keeps only the length from the most recent call.
             Delka = Response.ContentLength
             Response.Close()
             Return CInt(Delka)
