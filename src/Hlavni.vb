@@ -1,6 +1,5 @@
 Imports System.Net
 Imports System.IO
-Imports System.Runtime.Remoting.Messaging
 
 Partial Public Class Hlavni
     Inherits System.Windows.Forms.Form
