@@ -64,7 +64,7 @@ Partial Class Hlavni
     Public Delka As Long
     Public pozice As Long
     Public zbytek As Integer
-    Public buffe As Byte()
+    Public buffer As Byte()
     Public kroku As Integer
     Public last As Long
     Public s As String()

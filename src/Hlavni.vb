@@ -536,16 +536,16 @@ Partial Public Class Hlavni
             WRes = WReq.GetResponse
             Delka = WRes.ContentLength
             pruh.Maximum = CInt(Delka)
-            buffe = New Byte(65535) {}
+            buffer = New Byte(65535) {}
             pozice = 0
             last = 0
             lastUpdate = Now
             StreamFile = New FileStream(soubor, FileMode.Create)
             Using odpoved = WRes.GetResponseStream()
                 Do
-                    Dim precteno = odpoved.Read(buffe, 0, buffe.Length)
+                    Dim precteno = odpoved.Read(buffer, 0, buffer.Length)
                     If precteno = 0 Then Exit Do
-                    StreamFile.Write(buffe, 0, precteno)
+                    StreamFile.Write(buffer, 0, precteno)
                     pozice += precteno
                     pruh.Value = CInt(pozice)
                     If (Now - lastUpdate).TotalSeconds >= 0.5 Then
